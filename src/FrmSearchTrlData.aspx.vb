@@ -85,7 +85,7 @@ Public Class FrmSearchTrlData
 
 
         ' The condition string holds only fixed text; user input travels only as parameters.
-        Dim dt As DataTable = BRAVEVEX.GetSelectDT(, , S_DatCond, , S_Parameters)
+        Dim dt As DataTable = DB.BraveVex.DAT.BRAVEVEX.GetSelectDT(, , S_DatCond, , S_Parameters)
         Return dt
     End Function
     Private Sub BindGridData()
