@@ -35,11 +35,11 @@ Public Class FrmSearchTrlData
         End If
     End Sub
 
-    Private Sub FrmActPayee_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.PreRender
+    Private Sub FrmSearchTrlData_PreRender(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.PreRender
 
     End Sub
 
-    Private Sub FrmActPayee_PreRenderComplete(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.PreRenderComplete
+    Private Sub FrmSearchTrlData_PreRenderComplete(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.PreRenderComplete
 
     End Sub
 
