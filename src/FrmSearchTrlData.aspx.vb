@@ -56,22 +56,22 @@ Public Class FrmSearchTrlData
         If Not S_SDate = "" Then
             ' Overlap test: a trip matches when it ends on or after the range start and starts on
             ' or before the range end, so a trip crossing either boundary is still found.
-            S_DatCond &= " And [出差結束日] >= @parSDate " & Chr(13) & Chr(10)
+            S_DatCond &= " And [出差結束日] >= @parSDate " & ControlChars.CrLf
             S_Parameters.Add(DBSQLTool.GetSqlParameter("@parSDate", S_SDate, SqlDbType.VarChar))
         End If
 
         S_EDate = ExtenDate.ToMyWesternDate(ctl_EDate.Text.Trim, MyEnumTools.EnumDate.DateSplitSymbol.SlashDeleteFromStart)
         If Not S_EDate = "" Then
-            S_DatCond &= " And [出差起始日] <= @parEDate " & Chr(13) & Chr(10)
+            S_DatCond &= " And [出差起始日] <= @parEDate " & ControlChars.CrLf
             S_Parameters.Add(DBSQLTool.GetSqlParameter("@parEDate", S_EDate, SqlDbType.VarChar))
         End If
 
         If Not ctl_EmpCode.Text.Trim = "" Then
-            S_DatCond &= " And [員工代碼]=@parEmpCode " & Chr(13) & Chr(10)
+            S_DatCond &= " And [員工代碼]=@parEmpCode " & ControlChars.CrLf
             S_Parameters.Add(DBSQLTool.GetSqlParameter("@parEmpCode", ctl_EmpCode.Text.Trim, SqlDbType.VarChar))
         End If
         If Not ctl_EmpName.Text.Trim = "" Then
-            S_DatCond &= " And [員工姓名] Like @parEmpName " & Chr(13) & Chr(10)
+            S_DatCond &= " And [員工姓名] Like @parEmpName " & ControlChars.CrLf
             ' Wrapping in % gives a contains match; any % or _ the user types also acts as a
             ' wildcard.
             S_Parameters.Add(DBSQLTool.GetSqlParameter("@parEmpName", "%" & ctl_EmpName.Text.Trim & "%", SqlDbType.NVarChar))
@@ -79,7 +79,7 @@ Public Class FrmSearchTrlData
 
         ' An empty selection applies no settlement filter; the page starts with "0" selected.
         If Not ctl_ActPayFlag.SelectedValue = "" Then
-            S_DatCond &= " And [已結報] = @parActPayFlag " & Chr(13) & Chr(10)
+            S_DatCond &= " And [已結報] = @parActPayFlag " & ControlChars.CrLf
             S_Parameters.Add(DBSQLTool.GetSqlParameter("@parActPayFlag", ctl_ActPayFlag.SelectedValue, SqlDbType.VarChar))
         End If
 
