@@ -85,13 +85,11 @@ Public Class FrmSearchTrlData
 
 
         ' The condition string holds only fixed text; user input travels only as parameters.
-        Dim dt As DataTable = DB.BraveVex.DAT.BRAVEVEX.GetSelectDT(, , S_DatCond, , S_Parameters)
-        Return dt
+        Return DB.BraveVex.DAT.BRAVEVEX.GetSelectDT(, , S_DatCond, , S_Parameters)
     End Function
     Private Sub BindGridData()
-        Dim dt As DataTable = LoadGridData()
         With GridView1
-            .DataSource = dt
+            .DataSource = LoadGridData()
             .DataBind()
         End With
     End Sub
